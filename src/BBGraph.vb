@@ -50,6 +50,12 @@ Public Class BBGraph
         DrawXGrid(e)
     End Sub
 
+    Private Sub DrawBorder(ByVal e As PaintEventArgs)
+        'The plot area inside the borders, which the scales and grids work in
+        mRectBorder = New Rectangle(mBorderLeft, mBorderTop, Me.ClientSize.Width - (mBorderLeft + mBorderRight), Me.ClientSize.Height - (mBorderTop + mBorderBottom))
+        e.Graphics.DrawRectangle(Pens.Black, mRectBorder)
+    End Sub
+
     Public Sub ClearAll()
         ds.Tables("t").Rows.Clear()
     End Sub

@@ -47,10 +47,10 @@ Public Class BBGraph2
 
     Public Property PlotPoints()
         Get
-            Return mPlotPoints
+            Return PlotPointsToolStripMenuItem.Checked
         End Get
         Set(ByVal Value)
-            mPlotPoints = Value
+            PlotPointsToolStripMenuItem.Checked = Value
             Me.Refresh()
         End Set
     End Property
@@ -77,6 +77,12 @@ Public Class BBGraph2
             cmbG2T1.Items.Add("Channel " & i)
             cmbG2T2.Items.Add("Channel " & i)
         Next
+    End Sub
+
+    'Mono's Refresh invalidates only the direct children, and the graphs are drawn in pnlDraw further down
+    Public Overrides Sub Refresh()
+        MyBase.Refresh()
+        pnlDraw.Refresh()
     End Sub
 
     Private Sub BuildDataSet()
@@ -155,6 +161,16 @@ Public Class BBGraph2
 
         DrawCursor1(e)
 
+    End Sub
+
+    Private Sub DrawBorder(ByVal e As System.Windows.Forms.PaintEventArgs)
+        'Stack the graphs in pnlDraw with the same height, each with mBorderTop above it for titles,
+        'and leave mBorderBottom under the last one for its time labels, clear of HScrollBar1
+        Dim h As Integer = (pnlDraw.ClientSize.Height - HScrollBar1.Height - mBorderBottom) / numGraphs - mBorderTop
+        For k = 1 To numGraphs
+            mRect(k) = New Rectangle(mBorderLeft, mBorderTop + (k - 1) * (h + mBorderTop), pnlDraw.ClientSize.Width - (mBorderLeft + mBorderRight), h)
+            e.Graphics.DrawRectangle(Pens.Black, mRect(k))
+        Next
     End Sub
 
     Private Sub DrawCursor1(ByVal e As System.Windows.Forms.PaintEventArgs)
@@ -748,7 +764,12 @@ Public Class BBGraph2
     End Sub
 
     Private Sub PlotPointsToolStripMenuItem_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PlotPointsToolStripMenuItem.CheckedChanged
+        chkPlotPoints.Checked = PlotPointsToolStripMenuItem.Checked
         Me.Refresh()
+    End Sub
+
+    Private Sub chkPlotPoints_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkPlotPoints.CheckedChanged
+        PlotPointsToolStripMenuItem.Checked = chkPlotPoints.Checked
     End Sub
 
     Private Sub GraphColorToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GraphColorToolStripMenuItem.Click

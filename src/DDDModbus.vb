@@ -1112,7 +1112,7 @@ Public Class DDDModbus
             Try
                 j = CType(i, Int16)
                 TxString = ""
-                For k As Short = 0 To j - 1
+                For k As Short = 0 To j
                     TxString = TxString + String.Format("{0:X2} ", txbuff(k))
                 Next
                 frmCA.PrintMsg("Write")

@@ -22,10 +22,12 @@ Partial Class dlgSaveConfig
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Me.TableLayoutPanel1 = New System.Windows.Forms.TableLayoutPanel()
         Me.Cancel_Button = New System.Windows.Forms.Button()
         Me.ProgressBar1 = New System.Windows.Forms.ProgressBar()
         Me.lblMessage = New System.Windows.Forms.Label()
+        Me.tmrProgress = New System.Windows.Forms.Timer(Me.components)
         Me.TableLayoutPanel1.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -69,6 +71,11 @@ Partial Class dlgSaveConfig
         Me.lblMessage.TabIndex = 2
         Me.lblMessage.Text = "Reading configuration registers from RTU..."
         '
+        'tmrProgress
+        '
+        Me.tmrProgress.Enabled = True
+        Me.tmrProgress.Interval = 200
+        '
         'dlgSaveConfig
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
@@ -96,5 +103,6 @@ Partial Class dlgSaveConfig
     Friend WithEvents Cancel_Button As System.Windows.Forms.Button
     Friend WithEvents ProgressBar1 As System.Windows.Forms.ProgressBar
     Friend WithEvents lblMessage As System.Windows.Forms.Label
+    Friend WithEvents tmrProgress As System.Windows.Forms.Timer
 
 End Class

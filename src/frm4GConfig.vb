@@ -84,6 +84,8 @@ Public Class frm4GConfig
         cmbBoxNum.Enabled = rbBoxInput.Checked
         cmbInputNum.Enabled = rbBoxInput.Checked
         cmbCustom.Enabled = rbCustom.Checked
+        'Mono validates every child on Close, so the custom address is checked only when chosen
+        cmbCustom.CausesValidation = rbCustom.Checked
         cmbSpecialRegister.Enabled = rbSpecialRegister.Checked
     End Sub
     ''' <summary>
