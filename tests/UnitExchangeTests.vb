@@ -81,12 +81,14 @@ Public Class UnitExchangeTests
         Using frm As Form1 = ShowForm1()
             Connect(frm, unit.Port)
             For Each confirm As String In {"No", "Yes"}
-                Using answering As Timer = Answer(confirm), writing As Timer = OnForm(Of dlgModbusWrite)(Sub(dlg)
-                                                                     dlg.cmbModbusRegisters.Text = "6000"
-                                                                     dlg.TextBox1.Text = "4321"
-                                                                     dlg.OK_Button.PerformClick()
-                                                                     If dlg.Visible Then dlg.Cancel_Button.PerformClick()
-                                                                 End Sub)
+                Using answering As Timer = Answer(confirm), writing As Timer = OnForm(Of dlgModbusWrite)(
+                    Sub(dlg)
+                        dlg.cmbModbusRegisters.Text = "6000"
+                        dlg.TextBox1.Text = "4321"
+                        'Answered No, the dialog stays open
+                        dlg.OK_Button.PerformClick()
+                        If dlg.Visible Then dlg.Cancel_Button.PerformClick()
+                    End Sub)
                     frm.ModbusWriteToolStripMenuItem.PerformClick()
                 End Using
                 Assert.Equal(If(confirm = "Yes", 1, 0), frm.DDDModbus1.WriteCount)
