@@ -96,6 +96,7 @@ Public Class BBGraph
             minY = ds.Tables("t").AsEnumerable.Min(Function(w) w.Field(Of Decimal)("val"))
 
         Catch ex As Exception
+            wndPen.Dispose()
             Return
         End Try
 
@@ -130,6 +131,7 @@ Public Class BBGraph
 
             LoopCount += 1
         Next
+        wndPen.Dispose()
     End Sub
 
     Private Function GrXScale(ByVal gx As Decimal, ByVal dxmax As Decimal, ByVal dx As Decimal) As Decimal
@@ -162,20 +164,21 @@ Public Class BBGraph
         Dim gridSpacing
         Dim wndPen As New Pen(Color.Gray, 1)
 
-        gridSpacing = (e.ClipRectangle.Width - (mBorderLeft + mBorderRight)) / mNumXGridLines
+        gridSpacing = (Me.ClientSize.Width - (mBorderLeft + mBorderRight)) / mNumXGridLines
 
         ' Only inner lines are drawn. Ten divisions give nine lines.
         For i = 1 To mNumXGridLines - 1
-            startpoint = New Point((i * gridSpacing) + mBorderLeft, e.ClipRectangle.Height - mBorderBottom)
+            startpoint = New Point((i * gridSpacing) + mBorderLeft, Me.ClientSize.Height - mBorderBottom)
             endpoint = New Point((i * gridSpacing) + mBorderLeft, mBorderTop)
             e.Graphics.DrawLine(wndPen, startpoint, endpoint)
         Next
+        wndPen.Dispose()
 
-        e.Graphics.DrawString(minX.Date, mScaleFont, mScaleBrush, mBorderLeft, e.ClipRectangle.Height - mBorderBottom) 'Add X Label
-        e.Graphics.DrawString(Format(minX.Hour, "00") & ":" & Format(minX.Minute, "00") & ":" & Format(minX.Second, "00"), mScaleFont, mScaleBrush, mBorderLeft, e.ClipRectangle.Height - (mBorderBottom / 3 * 1.75)) 'Add X Label
+        e.Graphics.DrawString(minX.Date, mScaleFont, mScaleBrush, mBorderLeft, Me.ClientSize.Height - mBorderBottom) 'Add X Label
+        e.Graphics.DrawString(Format(minX.Hour, "00") & ":" & Format(minX.Minute, "00") & ":" & Format(minX.Second, "00"), mScaleFont, mScaleBrush, mBorderLeft, Me.ClientSize.Height - (mBorderBottom / 3 * 1.75)) 'Add X Label
 
-        e.Graphics.DrawString(maxX.Date, mScaleFont, mScaleBrush, e.ClipRectangle.Width - (mBorderLeft * 1.2), e.ClipRectangle.Height - mBorderBottom) 'Add X Label
-        e.Graphics.DrawString(Format(maxX.Hour, "00") & ":" & Format(maxX.Minute, "00") & ":" & Format(maxX.Second, "00"), mScaleFont, mScaleBrush, e.ClipRectangle.Width - (mBorderLeft * 1.2), e.ClipRectangle.Height - (mBorderBottom / 3 * 1.75)) 'Add X Label
+        e.Graphics.DrawString(maxX.Date, mScaleFont, mScaleBrush, Me.ClientSize.Width - (mBorderLeft * 1.2), Me.ClientSize.Height - mBorderBottom) 'Add X Label
+        e.Graphics.DrawString(Format(maxX.Hour, "00") & ":" & Format(maxX.Minute, "00") & ":" & Format(maxX.Second, "00"), mScaleFont, mScaleBrush, Me.ClientSize.Width - (mBorderLeft * 1.2), Me.ClientSize.Height - (mBorderBottom / 3 * 1.75)) 'Add X Label
     End Sub
 
     Private Sub DrawYGrid(ByVal e As PaintEventArgs)
@@ -191,10 +194,11 @@ Public Class BBGraph
         ' Inclusive loop: the top line shows min + span. With span 10 and min 5 the labels read
         ' 15, 13, 11, 9, 7, 5.
         For i = 0 To mNumYGridLines
-            startpoint = New Point(e.ClipRectangle.Width - mBorderRight, (i * gridSpacing) + mBorderTop)
+            startpoint = New Point(Me.ClientSize.Width - mBorderRight, (i * gridSpacing) + mBorderTop)
             endpoint = New Point(mBorderLeft, (i * gridSpacing) + mBorderTop)
             e.Graphics.DrawLine(wndPen, startpoint, endpoint)
             e.Graphics.DrawString(((bbTmp(0).YSpan / mNumYGridLines) * (mNumYGridLines - i)) + bbTmp(0).mYScaleMin, mScaleFont, mScaleBrush, mBorderLeft / 6, ((i * gridSpacing) + mBorderTop) - ff.GetHeight(e.Graphics) / 2)
         Next
+        wndPen.Dispose() : ff.Dispose() : scaleBrush.Dispose()
     End Sub
 End Class

@@ -190,6 +190,7 @@ Public Class BBGraph2
             pt2 = New Point(mCursorPix, mRect(2).Top)
             e.Graphics.DrawLine(p, pt1, pt2)
         End If
+        p.Dispose()
 
     End Sub
 
@@ -198,11 +199,10 @@ Public Class BBGraph2
         'DOES NOT LOADCHANNEL()
         'This should load all the data (or try)
         Dim fields() As String
-        Dim csvFile As String
+        Dim csvFile As String = ""
         '***Enable by user
         Try
-            OpenFileDialog1.ShowDialog()
-            csvFile = OpenFileDialog1.FileName
+            If OpenFileDialog1.ShowDialog() = DialogResult.OK Then csvFile = OpenFileDialog1.FileName
 
             If csvFile = "" Then
                 'Do nothing
@@ -230,10 +230,9 @@ Public Class BBGraph2
                     Dim dr As Data.DataRow = ds.Tables("t").Rows.Add()
                     j = 0
                     For Each s As String In fields
-                        If j > 32 Then Exit For 'safety precaution 32
-                        ' Field k goes to column k - 2, so field 2 goes to "ts" and field 3 to
-                        ' "Channel 1". The cap stops after field 32, so "Channel 30" is the last
-                        ' column filled and the rest keep their default of 0.
+                        If j > 34 Then Exit For 'safety precaution: "ts" and 32 channels
+                        ' Field k goes to column k - 2, so field 2 goes to "ts", field 3 to
+                        ' "Channel 1" and field 34 to "Channel 32".
                         If j > 1 Then dr(j - 2) = s
                         j += 1
                     Next
@@ -282,7 +281,7 @@ Public Class BBGraph2
         Dim data(), dataX() As Decimal                            'arrays of decimal data points and corresponding x values
         Dim dateUsed() As DateTime                                'actual times of data (used to determine if initial or final point has valid timestamp)
         Dim j As Integer = 0                                      'point number (x value)
-        Dim ypt As Decimal, xpt As Integer                        'point values to plot
+        Dim ypt, ypt0 As Decimal, xpt As Integer                  'point values to plot (ypt0 is pt0's)
         Dim YScaleMax, YScaleMin As Decimal                       'used for scaling the Y values
         Dim pt0, pt1 As Point                                     'Points used in the plot
         Dim dr() As Data.DataRow                                  'the datarow selected from the DataSet
@@ -327,6 +326,7 @@ Public Class BBGraph2
             PPen.mYScaleMin = YScaleMin - 0.5
 
         Catch ex As Exception
+            p.Dispose()
             Exit Sub
         End Try
 
@@ -380,14 +380,16 @@ Public Class BBGraph2
                         End If
 
                         mCursorPosition = GrXUnScale(mCursorPix) 'Make the cutsor agree with the line no matter what
-                        PPen.CursorValue = CDec(dri(PPen.Name))
+                        PPen.CursorValue = If(mCursorPix = pt0.X, ypt0, ypt)
                     End If
                 End If
 
                 pt0 = pt1
+                ypt0 = ypt
             End If
             i += 1
         Next
+        p.Dispose()
 
     End Sub
 
@@ -422,8 +424,9 @@ Public Class BBGraph2
 
         Dim outGx As Decimal
         ' gx is the pixel width; dxmax (the visible span) and dx (the offset) are in seconds.
-        ' Width 500, span 1000 and offset 250 give 125 px right of mRect(1).Left. dxmax must not
-        ' be zero.
+        ' Width 500, span 1000 and offset 250 give 125 px right of mRect(1).Left. A span of 0
+        ' (rows that share one time, or under a second in view) puts the points at the left edge.
+        If dxmax = 0 Then Return mRect(1).Left
         outGx = gx / dxmax * dx + mRect(1).Left
         Return outGx
 
@@ -473,6 +476,7 @@ Public Class BBGraph2
                 End If
             Next
         Next
+        p.Dispose() : p2.Dispose()
 
         ' Time labels appear only under the last graph, at both ends, as the date and then
         ' hh:mm:ss.
@@ -505,6 +509,7 @@ Public Class BBGraph2
 
             Next
         Next
+        p.Dispose()
     End Sub
 
     Private Sub DrawYAxis(ByVal e As System.Windows.Forms.PaintEventArgs, ByVal PPen As BBTrace)
@@ -526,6 +531,7 @@ Public Class BBGraph2
             e.Graphics.DrawString(CStr(((PPen.YSpan() / mNumYGridLines) * (mNumYGridLines - i)) + PPen.mYScaleMin), mScaleFont, sbrush, mRect(PPen.GraphNum).Left - ((mScaleFont.SizeInPoints) * (5)), ((i * skip) + mRect(PPen.GraphNum).Top) - (mScaleFont.GetHeight(e.Graphics) / 2))
 
         Next
+        sbrush.Dispose()
 
     End Sub
 
@@ -546,6 +552,7 @@ Public Class BBGraph2
             e.Graphics.DrawString(CStr(((PPen.YSpan() / mNumYGridLines) * (mNumYGridLines - i)) + PPen.mYScaleMin), mScaleFont, sbrush, mRect(PPen.GraphNum).Right + ((mScaleFont.SizeInPoints) * (1)), ((i * skip) + mRect(PPen.GraphNum).Top) - (mScaleFont.GetHeight(e.Graphics) / 2))
 
         Next
+        sbrush.Dispose()
 
     End Sub
 

@@ -5,6 +5,8 @@ Public Class COMSetup
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
 
+        'A timeout that is not a number keeps the dialog open; its Validating has said why
+        If Not IsNumeric(txtMBTimeout.Text) Then Exit Sub
         mDDDMB.mModbusID = cmbModbusID.Text
         ' Polling starts only when OK is pressed; Cancel stops it.
         mDDDMB.tmrPollEngine.Enabled = True
@@ -210,10 +212,10 @@ Public Class COMSetup
 
                 Else
 
-                    lblIPStatus.Text = "Failed"
                     ' Setting Checked to False re-enters this handler and runs the disconnect
-                    ' branch, which re-enables the address fields.
+                    ' branch, which re-enables the address fields; the status is set after it.
                     chkSocket.Checked = False
+                    lblIPStatus.Text = "Failed"
 
                 End If
 

@@ -336,7 +336,8 @@ Public Class DDDModbus
     ''' <summary>
     ''' Relays 1-16 use RELAYIMAGE, 17-32 use RELAY1732IMAGE, and 33 uses bit 0 of RELAY33IMAGE;
     ''' relay 20, for example, tests mask 8. Return Nothing gives False, so any relay reads as off
-    ''' while RELAYIMAGE or RELAY1732IMAGE is unread, or when the number is outside 1-33.
+    ''' while RELAYIMAGE or RELAY1732IMAGE is unread, relay 33 while RELAY33IMAGE is unread, and
+    ''' a number outside 1-33.
     ''' </summary>
     Public Function GetRelayOutput(ByVal RelayOut As Integer) As Boolean
         'Get the Relay Output from the Image Registers
@@ -359,6 +360,7 @@ Public Class DDDModbus
             regnum = CType(DataSet1.Tables("ModbusQuaroRen").Rows(SD32.RELAY1732IMAGE).Item("value"), Integer)
         ElseIf RelayOut = 33 Then
             RelayOut = 0
+            If IsDBNull(DataSet1.Tables("ModbusQuaroRen").Rows(SD32.RELAY33IMAGE).Item("value")) Then Return Nothing
             regnum = CType(DataSet1.Tables("ModbusQuaroRen").Rows(SD32.RELAY33IMAGE).Item("value"), Integer)
         Else
             Return Nothing
@@ -395,6 +397,7 @@ Public Class DDDModbus
             ' A fresh TcpClient is kept so netSckClient is never Nothing and the next PortConnect
             ' starts unconnected.
             netSckClient.Client.Disconnect(True)
+            netSckClient.Close()
             netSckClient = New TcpClient
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -424,8 +427,9 @@ Public Class DDDModbus
     End Sub
 
     ''' <summary>
-    ''' SerialPort raises DataReceived on a secondary thread. The table updates and the RecComplete
-    ''' and SendReceive handlers reached from here therefore run off the UI thread.
+    ''' SerialPort raises DataReceived on a secondary thread, so the reply is handed to the UI
+    ''' thread, where the poll timer works on the same queue and table. SendReceive handlers still
+    ''' run off the UI thread.
     ''' </summary>
     Private Sub SerialPort1_DataReceived(ByVal sender As Object, ByVal e As System.IO.Ports.SerialDataReceivedEventArgs) Handles SerialPort1.DataReceived
 
@@ -445,7 +449,7 @@ Public Class DDDModbus
                 readbytes = SerialPort1.Read(bytes, 0, SerialPort1.ReceivedBytesThreshold) 'Retrieve the number of bytes comming in from the serial port
                 SerialPort1.DiscardInBuffer()
 
-                GetModbusPacket(bytes)
+                Me.BeginInvoke(New MethodInvoker(Sub() GetModbusPacket(bytes)))
             End If
 
         Catch ex As Exception
@@ -458,6 +462,7 @@ Public Class DDDModbus
         Dim i As Object
         Dim tmpstr As String = ""
         Dim FoundOne As Boolean
+        Dim InFlight As cModbusRequest = Nothing
         Dim CurrentModbusRegister As Integer
         Dim modbusregbuff As Integer
         Dim NowTime As DateTime = Now
@@ -478,13 +483,9 @@ Public Class DDDModbus
                     ' and a two-byte CRC, which is 2*n+5 bytes. For example, 3 registers give 11
                     ' bytes, and a reply of any other length is dropped below.
                     modbusregbuff = (2 * CurrentRequest.mbrNumRegs) + 5
-                    '*************************
-                    CurrentRequest.mbComplete = True
-                    RaiseEvent RecComplete(CurrentRequest.mKey)
-                    ' Remove inside For Each is followed straight by Exit For, so the enumeration
-                    ' never continues over the changed collection.
-                    cModbusRequests.Remove(CurrentRequest.mKey)
-                    '************************
+                    ' It is completed below once its values are stored; a bad reply leaves it to
+                    ' time out in the poll timer.
+                    InFlight = CurrentRequest
                     FoundOne = True
                     Exit For
                 End If
@@ -548,6 +549,12 @@ Public Class DDDModbus
                 CurrentModbusRegister += 1
 
             End While
+
+            '*************************
+            InFlight.mbComplete = True
+            RaiseEvent RecComplete(InFlight.mKey)
+            cModbusRequests.Remove(InFlight.mKey)
+            '************************
 
         Catch ex As Exception
         End Try
@@ -736,7 +743,7 @@ Public Class DDDModbus
         byt(5) = CInt(Int(numRegs And &HFF))
         CalcTxCRC(byt, 7)
         numExpected = CType(2 * numRegs + 5, Byte)
-        bbWriteBytes(byt, numExpected, 8)
+        bbWriteBytes(byt, 8, numExpected)
 
     End Sub
     ''' <summary>
@@ -1085,6 +1092,8 @@ Public Class DDDModbus
                 Catch
                     tempRegVal = 0
                 End Try
+                ' Negative values go out as their 16-bit two's complement, so -2 is FF FE.
+                If tempRegVal < 0 Then tempRegVal = tempRegVal And &HFFFF
                 ' Values above 65535 are clamped, so 70000 goes out as FF FF.
                 If tempRegVal > UInt16.MaxValue Then
                     tempRegVal = UInt16.MaxValue

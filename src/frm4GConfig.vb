@@ -8,18 +8,23 @@ Public Class frm4GConfig
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         'set SourceAddress
-        If rbBoxInput.Checked = True Then
-            ' Box and input encode as mANIN + box*32 + input - 1, e.g. 958 + 2*32 + 5 - 1 = 1026.
-            ' Set4GConfig decodes with a fixed base of 958, so the two only match when mANIN is
-            ' 958. CInt throws on empty or non-numeric text.
-            mSourceAddress = mANIN + (CInt(cmbBoxNum.Text) * 32) + CInt(cmbInputNum.Text) - 1
-        ElseIf rbSpecialRegister.Checked = True Then
-            ' Register n maps to 882 + n, so register 1 is 883, the inverse of the decode in
-            ' Set4GConfig.
-            mSourceAddress = CInt(cmbSpecialRegister.Text) + 882
-        ElseIf rbCustom.Checked = True Then
-            mSourceAddress = CInt(cmbCustom.Text)
-        End If
+        Try
+            If rbBoxInput.Checked = True Then
+                ' Box and input encode as mANIN + box*32 + input - 1, e.g. 958 + 2*32 + 5 - 1 = 1026.
+                ' Set4GConfig decodes with a fixed base of 958, so the two only match when mANIN is
+                ' 958. CInt throws on empty or non-numeric text, and the dialog then stays open.
+                mSourceAddress = mANIN + (CInt(cmbBoxNum.Text) * 32) + CInt(cmbInputNum.Text) - 1
+            ElseIf rbSpecialRegister.Checked = True Then
+                ' Register n maps to 882 + n, so register 1 is 883, the inverse of the decode in
+                ' Set4GConfig.
+                mSourceAddress = CInt(cmbSpecialRegister.Text) + 882
+            ElseIf rbCustom.Checked = True Then
+                mSourceAddress = CInt(cmbCustom.Text)
+            End If
+        Catch ex As Exception
+            MsgBox(ex.Message)
+            Exit Sub
+        End Try
         blnCancel = False
         Me.Close()
     End Sub
@@ -32,8 +37,8 @@ Public Class frm4GConfig
     Public Sub Set4GConfig(ByVal iAddress As UShort)
         mAddress = iAddress
 
-        ' The ranges are tested in this order. Addresses that match neither earlier range but are
-        ' 2000 or less show as custom; higher ones leave the controls unchanged.
+        ' The ranges are tested in this order. Addresses that match neither earlier range show as
+        ' custom, up to 65535 as the custom box accepts.
         If iAddress >= 958 And iAddress < 1982 Then
             'numbers 0 through 31, subtract 1 from each value box
             Dim iUnitNum As UShort = Get4UnitNum(iAddress)
@@ -45,7 +50,7 @@ Public Class frm4GConfig
         ElseIf iAddress >= 883 And iAddress <= 947 Then
             rbSpecialRegister.Checked = True
             cmbSpecialRegister.Text = iAddress - 883 + 1
-        ElseIf iAddress >= 0 And iAddress <= 2000 Then
+        ElseIf iAddress >= 0 And iAddress <= 65535 Then
             rbCustom.Checked = True
             cmbCustom.Text = CStr(iAddress)
         End If

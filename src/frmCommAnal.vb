@@ -18,14 +18,17 @@ Public Class frmCommAnal
     End Sub
 
     Private Sub mPrintMsg(ByVal msg As String)
+        ' The caret goes to the end first, so output is appended wherever the user clicked or
+        ' selected.
+        rtf1.SelectionStart = rtf1.TextLength
         rtf1.SelectionColor = Color.Black
         BoldOn()
-        ' SelectedText replaces the current selection, so output lands wherever the caret is.
         rtf1.SelectedText = vbNewLine & Now() & ": " & msg & vbNewLine
         BoldOff()
     End Sub
 
     Private Sub mPrintTX(ByVal msg As String)
+        rtf1.SelectionStart = rtf1.TextLength
         rtf1.SelectionColor = Color.Blue
         BoldOn()
         rtf1.SelectedText = vbNewLine & Now() & " TX: "
@@ -34,6 +37,7 @@ Public Class frmCommAnal
     End Sub
 
     Private Sub mPrintRX(ByVal msg As String)
+        rtf1.SelectionStart = rtf1.TextLength
         rtf1.SelectionColor = Color.Green
         BoldOn()
         ' There is no leading newline because the tick prints TX first and a TX line already ends

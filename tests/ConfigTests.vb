@@ -57,24 +57,33 @@ Public Class ConfigTests
     End Sub
 
     <Fact>
-    Public Sub FourGConfigRefusesNonNumericCustomAndCancelWritesNothing()
+    Public Sub FourGConfigRefusesNonNumericEntriesAndCancelWritesNothing()
         Dim unit As SD32Unit.Unit = StartUnit()
         unit.Registers(DDDModbus.SD32.RF4GMAP) = 1026
         Dim valid As Boolean = True
+        Dim stayed As Boolean
         Using frm As Form1 = ShowForm1()
             Connect(frm, unit.Port)
-            Using box As Timer = Answer("OK"), config As Timer = OnForm(Of frm4GConfig)(
+            Using box As Timer = Answer("OK", 2), config As Timer = OnForm(Of frm4GConfig)(
                 Sub(dlg)
                     dlg.rbCustom.Checked = True
                     dlg.cmbCustom.Text = "abc"
                     valid = dlg.ValidateChildren()
                     dlg.rbBoxInput.Checked = True
-                    dlg.Button2.PerformClick()
+                    'OK with an empty input number says why and keeps the dialog open
+                    dlg.cmbInputNum.Text = ""
+                    Try
+                        dlg.btnOK.PerformClick()
+                        stayed = dlg.Visible
+                    Finally
+                        dlg.Button2.PerformClick()
+                    End Try
                 End Sub)
                 frm.Config4GToolStripMenuItem.PerformClick()
                 Assert.False(box.Enabled)
             End Using
             Assert.False(valid)
+            Assert.True(stayed)
             Assert.Equal(0, frm.DDDModbus1.WriteCount)
         End Using
         Assert.Equal(1026, unit.Registers(DDDModbus.SD32.RF4GMAP))

@@ -25,6 +25,11 @@ Public Class DialogTests
             Dim ca As frmCommAnal = Application.OpenForms.OfType(Of frmCommAnal).Single(Function(f) f.Visible)
             ca.PrintMsg("first")
             WaitFor(Function() ca.rtf1.Text.Contains("first"))
+            'Output goes after what the user selected, not over it
+            ca.rtf1.SelectAll()
+            ca.PrintMsg("after")
+            WaitFor(Function() ca.rtf1.Text.Contains("after"))
+            Assert.True(ca.rtf1.Text.IndexOf("first") < ca.rtf1.Text.IndexOf("after"))
 
             ca.PauseResumeToolStripMenuItem.PerformClick()
             Assert.Equal("Resume", ca.PauseResumeToolStripMenuItem.Text)

@@ -9,18 +9,27 @@ Public Class UnitExchangeTests
         Dim unit As SD32Unit.Unit = StartUnit()
         Dim seen As New List(Of String)
         Using frm As Form1 = ShowForm1()
-            Using OnForm(Of COMSetup)(Sub(dlg)
-                                          dlg.txtIPAddress.Text = "127.0.0.1"
-                                          dlg.txtIPPort.Text = unit.Port
-                                          For Each use As Boolean In {True, False, True}
-                                              dlg.chkSocket.Checked = use
-                                              seen.Add(dlg.lblIPStatus.Text & " " & frm.DDDModbus1.IsPortOpen() & " " & dlg.OK_Button.Enabled)
-                                          Next
-                                          dlg.OK_Button.PerformClick()
-                                      End Sub)
+            Using boxes As Timer = Answer("OK", 3), setup As Timer = OnForm(Of COMSetup)(
+                Sub(dlg)
+                    dlg.txtIPAddress.Text = "127.0.0.1"
+                    dlg.txtIPPort.Text = unit.Port
+                    For Each use As Boolean In {True, False, True}
+                        dlg.chkSocket.Checked = use
+                        seen.Add(dlg.lblIPStatus.Text & " " & frm.DDDModbus1.IsPortOpen() & " " & dlg.OK_Button.Enabled)
+                    Next
+                    'A timeout that is not a number keeps the dialog open
+                    dlg.txtMBTimeout.Text = "abc"
+                    Try
+                        dlg.OK_Button.PerformClick()
+                        seen.Add(dlg.Visible.ToString())
+                    Finally
+                        dlg.txtMBTimeout.Text = "1000"
+                        dlg.OK_Button.PerformClick()
+                    End Try
+                End Sub)
                 frm.COMSetupToolStripMenuItem.PerformClick()
             End Using
-            Assert.Equal({"Connected True True", "Disconnected False False", "Connected True True"}, seen)
+            Assert.Equal({"Connected True True", "Disconnected False False", "Connected True True", "True"}, seen)
             Assert.Equal(170, frm.DDDModbus1.mModbusID)
             Assert.True(frm.DDDModbus1.tmrPollEngine.Enabled)
         End Using
@@ -60,9 +69,13 @@ Public Class UnitExchangeTests
         Using frm As Form1 = ShowForm1()
             Connect(frm, unit.Port)
             Dim ddd As DDDModbus = frm.DDDModbus1
+            'RecComplete's handlers see each read's values stored
+            Dim atComplete As New List(Of String)
+            AddHandler ddd.RecComplete, Sub(key As String) atComplete.Add(ddd.GetModbusValue(100) & "/" & ddd.GetModbusValue(11000))
             ddd.bbAddMBRequest(100, 2)
             ddd.bbAddMBRequest(11000, 1)
             WaitFor(Function() ddd.RequestCount = 0)
+            Assert.Equal({"1200/0", "1200/7"}, atComplete)
             Assert.Equal({"1200", "65534", "7"}, {ddd.GetModbusValue(100), ddd.GetModbusValue(101), ddd.GetModbusValue(11000)})
             Assert.Equal(65534, ddd.GetModbusInt(101))
             Assert.True(IsDate(ddd.GetModbusTimeStamp(11000)))
@@ -94,6 +107,9 @@ Public Class UnitExchangeTests
                 Assert.Equal(If(confirm = "Yes", 1, 0), frm.DDDModbus1.WriteCount)
             Next
             WaitFor(Function() unit.Registers(6000) = 4321)
+            'A negative value goes out as its 16-bit two's complement
+            frm.DDDModbus1.bbAddMBWrite(6001, -2)
+            WaitFor(Function() unit.Registers(6001) = 65534)
         End Using
     End Sub
 
@@ -124,9 +140,13 @@ Public Class UnitExchangeTests
             Dim ddd As DDDModbus = frm.DDDModbus1
             Assert.False(ddd.GetDigitalInput(1) Or ddd.GetRelayOutput(5))
             ddd.bbAddMBRequest(DDDModbus.SD32.DIGINIMAGE1, 3)
-            ddd.bbAddMBRequest(DDDModbus.SD32.RELAY1732IMAGE, 2)
+            ddd.bbAddMBRequest(DDDModbus.SD32.RELAY1732IMAGE, 1)
             WaitFor(Function() ddd.RequestCount = 0)
             Assert.Equal({1, 16, 18}, Enumerable.Range(1, 32).Where(Function(i) ddd.GetDigitalInput(i)))
+            'Relay 33 reads as off while its image register is unread
+            Assert.Equal({5, 20}, Enumerable.Range(1, 34).Where(Function(i) ddd.GetRelayOutput(i)))
+            ddd.bbAddMBRequest(DDDModbus.SD32.RELAY33IMAGE, 1)
+            WaitFor(Function() ddd.RequestCount = 0)
             Assert.Equal({5, 20, 33}, Enumerable.Range(1, 34).Where(Function(i) ddd.GetRelayOutput(i)))
         End Using
     End Sub
