@@ -7,7 +7,13 @@ Public Class COMSetup
 
         'A timeout that is not a number keeps the dialog open; its Validating has said why
         If Not IsNumeric(txtMBTimeout.Text) Then Exit Sub
-        mDDDMB.mModbusID = cmbModbusID.Text
+        Try
+            mDDDMB.mModbusID = cmbModbusID.Text
+        Catch ex As Exception
+            'An ID that is empty or not from 0 to 255 keeps the dialog open too
+            MsgBox(ex.Message)
+            Exit Sub
+        End Try
         ' Polling starts only when OK is pressed; Cancel stops it.
         mDDDMB.tmrPollEngine.Enabled = True
         mDDDMB.mModbusTimeout = CInt(txtMBTimeout.Text)

@@ -17,13 +17,17 @@ Public Class UnitExchangeTests
                         dlg.chkSocket.Checked = use
                         seen.Add(dlg.lblIPStatus.Text & " " & frm.DDDModbus1.IsPortOpen() & " " & dlg.OK_Button.Enabled)
                     Next
-                    'A timeout that is not a number keeps the dialog open
-                    dlg.txtMBTimeout.Text = "abc"
+                    'A timeout, then an ID, that is not a number keeps the dialog open
                     Try
+                        dlg.txtMBTimeout.Text = "abc"
+                        dlg.OK_Button.PerformClick()
+                        dlg.txtMBTimeout.Text = "1000"
+                        dlg.cmbModbusID.Text = ""
                         dlg.OK_Button.PerformClick()
                         seen.Add(dlg.Visible.ToString())
                     Finally
                         dlg.txtMBTimeout.Text = "1000"
+                        dlg.cmbModbusID.Text = "170"
                         dlg.OK_Button.PerformClick()
                     End Try
                 End Sub)
