@@ -99,13 +99,13 @@ Public Class BBGraph2
         Next
     End Sub
 
-    Private Sub BBGraph_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
+    Private Sub BBGraph2_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then
             Console.WriteLine(e.X & ", " & e.Y)
         End If
     End Sub
 
-    Private Sub BBGraph_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
+    Private Sub BBGraph2_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
 
     End Sub
 
@@ -123,7 +123,7 @@ Public Class BBGraph2
 
     End Sub
 
-    Private Sub Panel1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pnlDraw.Paint
+    Private Sub pnlDraw_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pnlDraw.Paint
 
         DrawBorder(e)
         DrawYGrid(e)                'NT-09/08/11-N draw the grids first (the sequence is important to get the backgrounds right)

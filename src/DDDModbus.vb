@@ -1179,9 +1179,9 @@ Public Class DDDModbus
     End Sub
 
     Private Sub bbReadSocket(ByVal numBytesToRead As Integer)
-        Dim mydbbuf(numBytesToRead - 1) As Byte
+        Dim replyBuffer(numBytesToRead - 1) As Byte
         Dim succeeded As Boolean
-        Dim bytesAvaialble As Integer
+        Dim bytesAvailable As Integer
 
         Dim StartTime As DateTime = Now
         ' Peek leaves the bytes in the socket until the whole reply is there, and then the second
@@ -1192,11 +1192,11 @@ Public Class DDDModbus
             ' Receive blocks until some data arrives or ReceiveTimeout passes. A timeout throws
             ' and ends the read in bbWriteBytes's Catch.
             netSckClient.ReceiveTimeout = mModbusTimeout
-            bytesAvaialble = netSckClient.Client.Receive(mydbbuf, numBytesToRead, SocketFlags.Peek)
-            If bytesAvaialble = numBytesToRead Then
+            bytesAvailable = netSckClient.Client.Receive(replyBuffer, numBytesToRead, SocketFlags.Peek)
+            If bytesAvailable = numBytesToRead Then
                 RaiseEvent SendReceive(False, True)
-                bytesAvaialble = netSckClient.Client.Receive(mydbbuf, numBytesToRead, SocketFlags.None)
-                GetModbusPacket(mydbbuf)
+                bytesAvailable = netSckClient.Client.Receive(replyBuffer, numBytesToRead, SocketFlags.None)
+                GetModbusPacket(replyBuffer)
                 succeeded = True
                 Exit Do
             End If

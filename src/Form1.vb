@@ -13,7 +13,7 @@ Public Class Form1
     Private Sub ModbusWriteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ModbusWriteToolStripMenuItem.Click
         Dim dlg As New dlgModbusWrite
         If dlg.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-            DDDModbus1.bbAddMBWrite(dlg.cmbModbusRegisters.Text, dlg.TextBox1.Text)
+            DDDModbus1.bbAddMBWrite(dlg.cmbModbusRegisters.Text, dlg.txtNewValue.Text)
         End If
     End Sub
 

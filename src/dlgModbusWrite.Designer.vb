@@ -27,7 +27,7 @@ Partial Class dlgModbusWrite
         Me.Cancel_Button = New System.Windows.Forms.Button()
         Me.Label1 = New System.Windows.Forms.Label()
         Me.Label2 = New System.Windows.Forms.Label()
-        Me.TextBox1 = New System.Windows.Forms.TextBox()
+        Me.txtNewValue = New System.Windows.Forms.TextBox()
         Me.cmbModbusRegisters = New System.Windows.Forms.ComboBox()
         Me.TableLayoutPanel1.SuspendLayout()
         Me.SuspendLayout()
@@ -84,15 +84,15 @@ Partial Class dlgModbusWrite
         Me.Label2.TabIndex = 4
         Me.Label2.Text = "New Value"
         '
-        'TextBox1
+        'txtNewValue
         '
-        Me.TextBox1.DataBindings.Add(New System.Windows.Forms.Binding("Text", My.MySettings.Default, "ModbusWriteValue", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
-        Me.TextBox1.Location = New System.Drawing.Point(119, 35)
-        Me.TextBox1.Name = "TextBox1"
-        Me.TextBox1.Size = New System.Drawing.Size(92, 20)
-        Me.TextBox1.TabIndex = 2
-        Me.TextBox1.Text = My.MySettings.Default.ModbusWriteValue
-        Me.TextBox1.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.txtNewValue.DataBindings.Add(New System.Windows.Forms.Binding("Text", My.MySettings.Default, "ModbusWriteValue", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+        Me.txtNewValue.Location = New System.Drawing.Point(119, 35)
+        Me.txtNewValue.Name = "txtNewValue"
+        Me.txtNewValue.Size = New System.Drawing.Size(92, 20)
+        Me.txtNewValue.TabIndex = 2
+        Me.txtNewValue.Text = My.MySettings.Default.ModbusWriteValue
+        Me.txtNewValue.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'cmbModbusRegisters
         '
@@ -113,7 +113,7 @@ Partial Class dlgModbusWrite
         Me.ClientSize = New System.Drawing.Size(223, 149)
         Me.Controls.Add(Me.Label2)
         Me.Controls.Add(Me.Label1)
-        Me.Controls.Add(Me.TextBox1)
+        Me.Controls.Add(Me.txtNewValue)
         Me.Controls.Add(Me.cmbModbusRegisters)
         Me.Controls.Add(Me.TableLayoutPanel1)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
@@ -132,7 +132,7 @@ Partial Class dlgModbusWrite
     Friend WithEvents OK_Button As System.Windows.Forms.Button
     Friend WithEvents Cancel_Button As System.Windows.Forms.Button
     Friend WithEvents cmbModbusRegisters As System.Windows.Forms.ComboBox
-    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents txtNewValue As System.Windows.Forms.TextBox
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents Label2 As System.Windows.Forms.Label
 

@@ -3,7 +3,7 @@ Public Class dlgModbusWrite
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
         ' Answering No returns without setting DialogResult, so the dialog stays open for the
         ' operator to change the register or value.
-        If MsgBox("Write " & Me.TextBox1.Text & " to register " & Me.cmbModbusRegisters.Text & "?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then
+        If MsgBox("Write " & Me.txtNewValue.Text & " to register " & Me.cmbModbusRegisters.Text & "?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then
             Exit Sub
         End If
         Me.DialogResult = System.Windows.Forms.DialogResult.OK

@@ -23,7 +23,7 @@ Partial Class frm4GConfig
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.GroupBox6 = New System.Windows.Forms.GroupBox
-        Me.Button2 = New System.Windows.Forms.Button
+        Me.btnCancel = New System.Windows.Forms.Button
         Me.btnOK = New System.Windows.Forms.Button
         Me.cmbCustom = New System.Windows.Forms.ComboBox
         Me.cmbSpecialRegister = New System.Windows.Forms.ComboBox
@@ -37,7 +37,7 @@ Partial Class frm4GConfig
         '
         'GroupBox6
         '
-        Me.GroupBox6.Controls.Add(Me.Button2)
+        Me.GroupBox6.Controls.Add(Me.btnCancel)
         Me.GroupBox6.Controls.Add(Me.btnOK)
         Me.GroupBox6.Controls.Add(Me.cmbCustom)
         Me.GroupBox6.Controls.Add(Me.cmbSpecialRegister)
@@ -52,14 +52,14 @@ Partial Class frm4GConfig
         Me.GroupBox6.TabIndex = 8
         Me.GroupBox6.TabStop = False
         '
-        'Button2
+        'btnCancel
         '
-        Me.Button2.Location = New System.Drawing.Point(231, 49)
-        Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(73, 24)
-        Me.Button2.TabIndex = 15
-        Me.Button2.Text = "Cancel"
-        Me.Button2.UseVisualStyleBackColor = True
+        Me.btnCancel.Location = New System.Drawing.Point(231, 49)
+        Me.btnCancel.Name = "btnCancel"
+        Me.btnCancel.Size = New System.Drawing.Size(73, 24)
+        Me.btnCancel.TabIndex = 15
+        Me.btnCancel.Text = "Cancel"
+        Me.btnCancel.UseVisualStyleBackColor = True
         '
         'btnOK
         '
@@ -159,7 +159,7 @@ Partial Class frm4GConfig
     Friend WithEvents rbBoxInput As System.Windows.Forms.RadioButton
     Friend WithEvents cmbInputNum As System.Windows.Forms.ComboBox
     Friend WithEvents cmbBoxNum As System.Windows.Forms.ComboBox
-    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents btnCancel As System.Windows.Forms.Button
     Friend WithEvents btnOK As System.Windows.Forms.Button
     Friend WithEvents cmbCustom As System.Windows.Forms.ComboBox
     Friend WithEvents cmbSpecialRegister As System.Windows.Forms.ComboBox

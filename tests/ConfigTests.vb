@@ -76,7 +76,7 @@ Public Class ConfigTests
                         dlg.btnOK.PerformClick()
                         stayed = dlg.Visible
                     Finally
-                        dlg.Button2.PerformClick()
+                        dlg.btnCancel.PerformClick()
                     End Try
                 End Sub)
                 frm.Config4GToolStripMenuItem.PerformClick()

@@ -101,7 +101,7 @@ Public Class UnitExchangeTests
                 Using answering As Timer = Answer(confirm), writing As Timer = OnForm(Of dlgModbusWrite)(
                     Sub(dlg)
                         dlg.cmbModbusRegisters.Text = "6000"
-                        dlg.TextBox1.Text = "4321"
+                        dlg.txtNewValue.Text = "4321"
                         'Answered No, the dialog stays open
                         dlg.OK_Button.PerformClick()
                         If dlg.Visible Then dlg.Cancel_Button.PerformClick()
