@@ -11,8 +11,8 @@ Public Class frm4GConfig
         Try
             If rbBoxInput.Checked = True Then
                 ' Box and input encode as mANIN + box*32 + input - 1, e.g. 958 + 2*32 + 5 - 1 = 1026.
-                ' Set4GConfig decodes with a fixed base of 958, so the two only match when mANIN is
-                ' 958. CInt throws on empty or non-numeric text, and the dialog then stays open.
+                ' Set4GConfig decodes with the fixed base SD32.ANIN, so the two only match when mANIN
+                ' is 958. CInt throws on empty or non-numeric text, and the dialog then stays open.
                 mSourceAddress = mANIN + (CInt(cmbBoxNum.Text) * 32) + CInt(cmbInputNum.Text) - 1
             ElseIf rbSpecialRegister.Checked = True Then
                 ' Register n maps to 882 + n, so register 1 is 883, the inverse of the decode in
@@ -39,7 +39,7 @@ Public Class frm4GConfig
 
         ' The ranges are tested in this order. Addresses that match neither earlier range show as
         ' custom, up to 65535 as the custom box accepts.
-        If iAddress >= 958 And iAddress < 1982 Then
+        If iAddress >= DDDModbus.SD32.ANIN And iAddress < 1982 Then
             'numbers 0 through 31, subtract 1 from each value box
             Dim iUnitNum As UShort = Get4UnitNum(iAddress)
             Dim iInputNum As UShort = Get4GInputNum(iUnitNum, iAddress)
@@ -58,7 +58,7 @@ Public Class frm4GConfig
 
     Private Function Get4UnitNum(ByVal iAddress As UShort) As Short
         ' Int floors the floating division, e.g. (1026 - 958) / 32 = 2.125 gives box 2.
-        Get4UnitNum = CUShort(Int((iAddress - 958) / 32))
+        Get4UnitNum = CUShort(Int((iAddress - DDDModbus.SD32.ANIN) / 32))
     End Function
 
     Private Function Get4GInputNum(ByVal iUnitNum As Short, ByVal iAddress As Short) As Short
