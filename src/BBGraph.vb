@@ -135,11 +135,9 @@ Public Class BBGraph
     End Sub
 
     Private Function GrXScale(ByVal gx As Decimal, ByVal dxmax As Decimal, ByVal dx As Decimal) As Decimal
-        Dim m As Decimal
         ' With 4 rows and gx = 200 the points land at 0, 50, 100 and 150 past the left edge, so
         ' the last point stops one step short of the right.
-        m = gx / dxmax * dx + mRectBorder.Left
-        Return m
+        Return gx / dxmax * dx + mRectBorder.Left
     End Function
 
     Private Function GrYScale(ByVal gy As Decimal, ByVal dymax As Decimal, ByVal dy As Decimal) As Decimal

@@ -409,8 +409,7 @@ Public Class BBGraph2
             ' seconds. If anything throws, the default DateTime is returned.
             Dim pXx As Decimal = (pX - mBorderLeft) / mRect(1).Width
             Dim diffSec As Integer = pXx * maxDT
-            Dim gRes As DateTime = DateAdd(DateInterval.Second, diffSec, minX)
-            Return gRes
+            Return DateAdd(DateInterval.Second, diffSec, minX)
 
         Catch ex As Exception
 
@@ -422,13 +421,11 @@ Public Class BBGraph2
         'Take the new pixel scale factor, the old time scale factor, and the local time coordinate
         'then return a pix coordinate.
 
-        Dim outGx As Decimal
         ' gx is the pixel width; dxmax (the visible span) and dx (the offset) are in seconds.
         ' Width 500, span 1000 and offset 250 give 125 px right of mRect(1).Left. A span of 0
         ' (rows that share one time, or under a second in view) puts the points at the left edge.
         If dxmax = 0 Then Return mRect(1).Left
-        outGx = gx / dxmax * dx + mRect(1).Left
-        Return outGx
+        Return gx / dxmax * dx + mRect(1).Left
 
     End Function
 

@@ -13,11 +13,9 @@ Public Class BBTrace
     Public CursorValue As Decimal
     Private mYSpan As UInteger
     Public Function YSpan() As UInteger
-        Dim tmp As UInteger
         ' Unsigned subtraction: keep mYScaleMin at or below mYScaleMax, because a negative span
         ' cannot be held.
-        tmp = mYScaleMax - mYScaleMin
-        Return tmp
+        Return mYScaleMax - mYScaleMin
     End Function
     Private mColor As Color
     Private mLineWeight As Single

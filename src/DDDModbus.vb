@@ -228,12 +228,10 @@ Public Class DDDModbus
     ''' </summary>
     Public Function GetModbusValue(ByVal mbAddress As Integer) As String
         Try
-            Dim retval As String
             If IsDBNull(DataSet1.Tables("ModbusQuaroRen").Rows(mbAddress).Item("value")) Then
                 Return "0"
             End If
-            retval = DataSet1.Tables("ModbusQuaroRen").Rows(mbAddress).Item("value")
-            Return retval
+            Return DataSet1.Tables("ModbusQuaroRen").Rows(mbAddress).Item("value")
         Catch ex As Exception
             Return ""
         End Try
@@ -244,9 +242,7 @@ Public Class DDDModbus
     ''' </summary>
     Public Function GetModbusTimeStamp(ByVal mbAddress As Integer) As String
         Try
-            Dim retval As String
-            retval = DataSet1.Tables("ModbusQuaroRen").Rows(mbAddress).Item("timestamp")
-            Return retval
+            Return DataSet1.Tables("ModbusQuaroRen").Rows(mbAddress).Item("timestamp")
         Catch ex As Exception
             Return ""
         End Try
@@ -255,12 +251,10 @@ Public Class DDDModbus
     Public Function GetModbusInt(ByVal mbAddress As Integer) As Integer
         ' Both an unread register and an out-of-range address give 0.
         Try
-            Dim retval As Integer
             If IsDBNull(DataSet1.Tables("ModbusQuaroRen").Rows(mbAddress).Item("value")) Then
                 Return 0
             End If
-            retval = DataSet1.Tables("ModbusQuaroRen").Rows(mbAddress).Item("value")
-            Return retval
+            Return DataSet1.Tables("ModbusQuaroRen").Rows(mbAddress).Item("value")
         Catch ex As Exception
             Return 0
         End Try
@@ -290,15 +284,13 @@ Public Class DDDModbus
             Return
         End If
 
-        Dim NewSiteNameTemp As String = NewSiteName
-
-        NewSiteNameTemp = NewSiteNameTemp.PadRight(4, "_"c)
-        NewSiteNameTemp = NewSiteNameTemp.Replace(" ", "_")
+        NewSiteName = NewSiteName.PadRight(4, "_"c)
+        NewSiteName = NewSiteName.Replace(" ", "_")
 
         ' The newvalue cells are staged before the write is queued because the frame reads them
         ' when it is built.
-        SetModbusNewValue(SD32.MBSITENAME, Asc(NewSiteNameTemp.Chars(0)) * 256 + Asc(NewSiteNameTemp.Chars(1)))
-        SetModbusNewValue(SD32.MBSITENAME + 1, Asc(NewSiteNameTemp.Chars(2)) * 256 + Asc(NewSiteNameTemp.Chars(3)))
+        SetModbusNewValue(SD32.MBSITENAME, Asc(NewSiteName.Chars(0)) * 256 + Asc(NewSiteName.Chars(1)))
+        SetModbusNewValue(SD32.MBSITENAME + 1, Asc(NewSiteName.Chars(2)) * 256 + Asc(NewSiteName.Chars(3)))
         bbAddMBWrites(SD32.MBSITENAME, 2)
 
     End Sub
@@ -354,19 +346,19 @@ Public Class DDDModbus
         End Try
         If RelayOut <= 16 Then
             RelayOut -= 1
-            regnum = CType(DataSet1.Tables("ModbusQuaroRen").Rows(SD32.RELAYIMAGE).Item("value"), Integer)
+            regnum = DataSet1.Tables("ModbusQuaroRen").Rows(SD32.RELAYIMAGE).Item("value")
         ElseIf RelayOut <= 32 Then
             RelayOut -= 17
-            regnum = CType(DataSet1.Tables("ModbusQuaroRen").Rows(SD32.RELAY1732IMAGE).Item("value"), Integer)
+            regnum = DataSet1.Tables("ModbusQuaroRen").Rows(SD32.RELAY1732IMAGE).Item("value")
         ElseIf RelayOut = 33 Then
             RelayOut = 0
             If IsDBNull(DataSet1.Tables("ModbusQuaroRen").Rows(SD32.RELAY33IMAGE).Item("value")) Then Return Nothing
-            regnum = CType(DataSet1.Tables("ModbusQuaroRen").Rows(SD32.RELAY33IMAGE).Item("value"), Integer)
+            regnum = DataSet1.Tables("ModbusQuaroRen").Rows(SD32.RELAY33IMAGE).Item("value")
         Else
             Return Nothing
         End If
         Try
-            TestBit = CInt(2 ^ RelayOut)
+            TestBit = 2 ^ RelayOut
             regnum = regnum And TestBit
         Catch ex As Exception
             'A lot of reasons to get The Exception
@@ -534,10 +526,10 @@ Public Class DDDModbus
             Dim tempval As Long
 
             While numBytesReceived <> 0
-                tempval = Val(rxbuff(i))
+                tempval = rxbuff(i)
                 tempval = tempval * 256
                 i += 1
-                tempval += Val(rxbuff(i))
+                tempval += rxbuff(i)
                 i += 1
                 numBytesReceived -= 2
 
@@ -572,7 +564,6 @@ Public Class DDDModbus
             Dim i As Object
             Dim j As Object
             Dim lng As Long
-            Dim TempValue As Byte
             Dim lbyte, hbyte As Byte
 
             Dim lng2 As Long
@@ -581,8 +572,7 @@ Public Class DDDModbus
             ' is compared with rxbuff(length-1) as the low byte and rxbuff(length) as the high
             ' byte, so rxbuff must have at least length+1 entries.
             For i = 0 To length - 2
-                TempValue = CInt(rxbuff(i))
-                lng2 = TempValue
+                lng2 = rxbuff(i)
                 lng = lng Xor lng2
 
                 For j = 0 To 7
@@ -595,10 +585,10 @@ Public Class DDDModbus
                 Next
             Next
 
-            lbyte = CInt(lng And &HFF)
+            lbyte = lng And &HFF
             lng = lng And &HFF00
             lng = lng / 256
-            hbyte = CInt(lng And &HFF)
+            hbyte = lng And &HFF
             If lbyte = rxbuff(length - 1) And hbyte = rxbuff(length) Then
                 CheckRxCRC = True
             End If
@@ -708,10 +698,10 @@ Public Class DDDModbus
         byt(0) = modbusID
         byt(1) = &H3
         ' Address and count go out big-endian, high byte first, unlike the CRC.
-        byt(2) = CInt(Int(addressBegin / 256))
-        byt(3) = CInt(Int(addressBegin And &HFF))
-        byt(4) = CInt(Int(numRegs / 256))
-        byt(5) = CInt(Int(numRegs And &HFF))
+        byt(2) = Int(addressBegin / 256)
+        byt(3) = addressBegin And &HFF
+        byt(4) = Int(numRegs / 256)
+        byt(5) = numRegs And &HFF
         CalcTxCRC(byt, 7)
         ' CType to Byte throws OverflowException above 255, so numRegs must stay at most 125
         ' (2*125+5 = 255). That is also the Modbus limit for a single register read.
@@ -738,9 +728,9 @@ Public Class DDDModbus
         byt(0) = modbusID
         byt(1) = &H4
         byt(2) = Int(addressBegin / 256)
-        byt(3) = CInt(Int(addressBegin And &HFF))
-        byt(4) = CInt(Int(numRegs / 256))
-        byt(5) = CInt(Int(numRegs And &HFF))
+        byt(3) = addressBegin And &HFF
+        byt(4) = Int(numRegs / 256)
+        byt(5) = numRegs And &HFF
         CalcTxCRC(byt, 7)
         numExpected = CType(2 * numRegs + 5, Byte)
         bbWriteBytes(byt, 8, numExpected)
@@ -755,7 +745,6 @@ Public Class DDDModbus
         Dim j As Object
         Dim lng As Long
         Dim lng2 As Long
-        Dim TempValue As Byte
         Dim lbyte, hbyte As Byte
         Dim CRCArray(2) As Byte
         '// We may have an old CRC in the last two bytes and we dont want to include those
@@ -764,8 +753,7 @@ Public Class DDDModbus
         ' arraySize-2 are hashed and the CRC lands in arraySize-1 and arraySize, so SendCmd3
         ' passes 7 for its 8-byte frame.
         For i = 0 To arraySize - 2
-            TempValue = CType(byteArray(i), Int16)
-            lng2 = TempValue
+            lng2 = byteArray(i)
             lng = lng Xor lng2
 
             For j = 0 To 7
@@ -1018,7 +1006,7 @@ Public Class DDDModbus
                 If cModbusWrites.Count = 0 And cModbusWriteRegs.Count = 0 Then
                     CurrentRequest.mbStarted = True
                     CurrentReqTime = 0
-                    SendCmd3(mModbusID, CurrentRequest.mbAddress, CType(CurrentRequest.mbrNumRegs, Long))
+                    SendCmd3(mModbusID, CurrentRequest.mbAddress, CurrentRequest.mbrNumRegs)
                 Else
                     PollEngineWrites()
                 End If
@@ -1073,12 +1061,12 @@ Public Class DDDModbus
             ' That makes it 8 bytes whatever the number of registers.
             numExpected = 8
             txbuff(2) = Int(StartReg / 256)
-            txbuff(3) = Int(StartReg And 255)
+            txbuff(3) = StartReg And 255
             txbuff(4) = Int(NumRegs / 256)
-            txbuff(5) = Int(NumRegs And 255)
+            txbuff(5) = NumRegs And 255
             ' This is the count of data bytes that follow, two per register, and it must fit in a
             ' byte.
-            txbuff(6) = Int(NumRegs * 2)
+            txbuff(6) = NumRegs * 2
             ' An Integer used as the condition loops while it is non-zero, once per register.
             While tempNumRegs
                 Try
@@ -1088,7 +1076,7 @@ Public Class DDDModbus
                     ' The value sent is whatever newvalue holds now, not what it held when the
                     ' write was queued. Any failure reading it, including an unset (DBNull) cell,
                     ' sends 0.
-                    tempRegVal = CType(DataSet1.Tables("ModbusQuaroRen").Rows(tempreg).Item("newvalue"), Long)
+                    tempRegVal = DataSet1.Tables("ModbusQuaroRen").Rows(tempreg).Item("newvalue")
                 Catch
                     tempRegVal = 0
                 End Try
@@ -1102,7 +1090,7 @@ Public Class DDDModbus
                 tempbyte = tempRegVal And 255
                 txbuff(i + 1) = tempbyte
                 tempRegVal = Int(tempRegVal / 256)
-                txbuff(i) = CByte(tempRegVal)
+                txbuff(i) = tempRegVal
                 tempreg += 1
                 tempNumRegs -= 1
                 i += 2
@@ -1119,7 +1107,7 @@ Public Class DDDModbus
             bbWriteBytes(txbuff, i + 1, 8)
             'Modbus Printing Stuff
             Try
-                j = CType(i, Int16)
+                j = i
                 TxString = ""
                 For k As Short = 0 To j
                     TxString = TxString + String.Format("{0:X2} ", txbuff(k))

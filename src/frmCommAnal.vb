@@ -52,13 +52,10 @@ Public Class frmCommAnal
         If rtf1.SelectionFont IsNot Nothing Then
             Dim currentFont As System.Drawing.Font = _
                rtf1.SelectionFont
-            Dim newFontStyle As FontStyle
-
-            newFontStyle = FontStyle.Bold
 
             rtf1.SelectionFont = New Font( _
                currentFont.FontFamily, _
-               currentFont.Size, newFontStyle)
+               currentFont.Size, FontStyle.Bold)
         End If
     End Sub
 
