@@ -453,7 +453,6 @@ Public Class DDDModbus
 
         Dim i As Object
         Dim tmpstr As String = ""
-        Dim FoundOne As Boolean
         Dim InFlight As cModbusRequest = Nothing
         Dim CurrentModbusRegister As Integer
         Dim modbusregbuff As Integer
@@ -478,14 +477,13 @@ Public Class DDDModbus
                     ' It is completed below once its values are stored; a bad reply leaves it to
                     ' time out in the poll timer.
                     InFlight = CurrentRequest
-                    FoundOne = True
                     Exit For
                 End If
             Next
 
             ' A reply with no read in flight is printed above and then discarded. This includes a
             ' write echo that arrives when no read has started.
-            If Not FoundOne Then
+            If InFlight Is Nothing Then
                 'We've got some bytes but we don't know who sent them.
                 'perhaps we have a bus contention issue
                 Exit Sub
